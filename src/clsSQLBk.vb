@@ -1,0 +1,215 @@
+Option Compare Text
+Option Explicit On 'introduccion de variables explicita
+Option Strict On 'protege las conversiones implicitas de tipos de datos
+Option Infer Off 'introduccion de tipos de datos incorrecta
+Imports Microsoft.VisualBasic
+Imports System.Data.SqlClient 'Names for Ado.net Classes
+Imports System.IO
+Imports System.Security.Cryptography 'Used for Hash and Encryption needs.)
+Imports System.Text 'Needed for ASCII/Unicode chars encoding.)
+Imports System.IO.Compression
+
+Public Class clsSQLBk
+	Private _Servidor As String
+  Private _TipoSeguridad As String
+  Private _Usuario As String
+  Private _Password As String
+  Private _NombreBD As String
+  Private _NombreBD2 As String
+
+	Private _FTPServidor As String
+  Private _FTPUsuario As String
+  Private _FTPPass As String
+  '------------------------------------------------------
+  'Comprimir archivo
+  Private Const TAMBUFFER As Long = 4096 * 1024 'EL NUMERO MULTIPLICADO POR KB MB GB etc
+  '------------------------------------------------------
+  'Para el log
+    Private CARPETADESTINO As String
+#Region "Constructores"
+  Public Sub New()
+    CARPETADESTINO = Left(Application.ExecutablePath, InStrRev(Application.ExecutablePath, "\", , CompareMethod.Text))
+  End Sub
+	Public Sub New(ByVal Servidor As String, ByVal TipoSeguridad As String, ByVal Usuario As String, ByVal Pass As String, ByVal NombreBD As String, Optional ByVal FTPServidor As String = "", Optional ByVal FTPUsuario As String = "", Optional ByVal FTPPass As String = "")
+		_Servidor = Servidor
+    _Usuario = Usuario
+		_Password = Pass
+		_NombreBD = NombreBD
+		_NombreBD2 = NombreBD & Format(Now, " yyyyMMdd HHmm")
+		_TipoSeguridad = TipoSeguridad
+    _FTPServidor = FTPServidor
+		_FTPUsuario = FTPUsuario
+		_FTPPass = FTPPass
+		CARPETADESTINO = Left(Application.ExecutablePath, InStrRev(Application.ExecutablePath, "\", , CompareMethod.Text))
+	End Sub
+#End Region
+#Region "Propiedades"
+	Public ReadOnly Property NombreBD() As String
+		Get
+			Return CARPETADESTINO & _NombreBD2 & ".bak"
+		End Get
+	End Property
+#End Region
+#Region "Metodos"
+
+	Public Sub RespaldaBD()
+
+    Dim Connstring As String
+    Dim Inicio As DateTime
+    Dim Fin As DateTime = Now
+    If _TipoSeguridad = "W" Then
+      Connstring = "Server=" & _Servidor & ";Integrated Security=true;Connection Timeout=0;Connection LifeTime=10"
+    Else
+      Connstring = "Server=" & _Servidor & ";Integrated Security=false;user id=" & _Usuario & ";pwd=" & _Password & ";Connection Timeout=30;Connection LifeTime=30"
+    End If
+    Dim Connection As New SqlConnection(Connstring)
+    'Abrimos la conexion
+    Try
+      Connection.Open()
+      CARPETADESTINO = Application.StartupPath & "\"
+      Dim cmd As SqlCommand = New SqlCommand("BACKUP DATABASE @NombreBD TO DISK=@Archivo", Connection)
+      cmd.Parameters.AddWithValue("@NombreBD", _NombreBD)
+      cmd.Parameters.AddWithValue("@Archivo", CARPETADESTINO & _NombreBD2 & ".bak")
+      cmd.CommandTimeout = 0
+      cmd.ExecuteNonQuery()
+      Connection.Close()
+      cmd = Nothing
+
+      Dim bakF As FileStream = File.OpenRead(CARPETADESTINO & _NombreBD2 & ".bak")
+      Inicio = Now
+      Call EscribeLog(Me.FHLog & " Respaldo OK: " & CARPETADESTINO & _NombreBD2 & ".bak  ( " & CStr(bakF.Length \ 1024L \ 1024L) & " Mb. en " & CStr(DateDiff(DateInterval.Second, Fin, Inicio) \ 60L) & " mins. " & CStr(DateDiff(DateInterval.Second, Fin, Inicio) - (DateDiff(DateInterval.Second, Fin, Inicio) \ 60L) * 60L) & " segs. )")
+      bakF.Close()
+      bakF = Nothing
+    Catch ex As Exception
+      EscribeLog(Me.FHLog & " Error al respaldar: " & ex.Message)
+    Finally
+      If Connection IsNot Nothing Then Connection.Dispose()
+    End Try
+
+  End Sub
+
+  Public Sub ComprimeBD()
+    Dim turbo As Byte() = New Byte(CInt(TAMBUFFER)) {}
+    Dim numero As Long
+    Dim fInfo As FileInfo
+    Try
+
+      Dim bakF As FileStream = File.OpenRead(CARPETADESTINO & _NombreBD2 & ".bak")
+      Dim bakGZF As FileStream = File.Create(CARPETADESTINO & _NombreBD2 & ".bak.gz")
+      '1.- Crear stream de archivos
+      Dim gzStream As GZipStream = New GZipStream(bakGZF, CompressionMode.Compress, True)
+      Try
+        numero = 0L
+        Do
+          numero = bakF.Read(turbo, 0, CInt(TAMBUFFER))
+          If numero > 0L Then
+            '4.- Escribir stream de archivos
+            gzStream.Write(turbo, 0, CInt(numero))
+          End If
+
+        Loop While numero > 0L
+        '5.- Cerrar stream de archivos
+        gzStream.Close()
+      Finally
+        If gzStream IsNot Nothing Then gzStream.Dispose()
+      End Try
+			Call EscribeLog(Me.FHLog & " Compresion OK: " & CARPETADESTINO & _NombreBD2 & ".bak.gz ( " & Format((1 - (bakGZF.Length / bakF.Length)), "00%") & " " & CStr(bakF.Length \ 1024L \ 1024L) & " Mb >> " & CStr((bakGZF.Length) \ 1024L \ 1024L) & " Mb )")
+
+      bakF.Close()
+			bakGZF.Close()
+      fInfo = New FileInfo(Me.NombreBD)
+
+      If fInfo.Exists Then fInfo.Delete()
+      fInfo = Nothing
+
+    Catch ex As Exception
+			EscribeLog(Me.FHLog & " Error al comprimir: " & ex.Message)
+		End Try
+
+  End Sub
+  Private Function TruncateHash(key As String, length As Integer) As Byte()
+		Dim sha As SHA1CryptoServiceProvider = New SHA1CryptoServiceProvider()
+    ' Hash the key 
+		Dim keyBytes As Byte() = Encoding.Unicode.GetBytes(key)
+		Dim hash As Byte() = sha.ComputeHash(keyBytes)
+    ' Truncate or pad the hash 
+    ReDim Preserve hash(length - 1)
+    Return hash
+  End Function
+
+  Public Function Encripta(ByRef buffer() As Byte, ByVal Llave As String) As Boolean
+    Dim i As Long
+    Dim KeyInts(0 To 9) As Byte
+    Dim Up As Long, Lk As Long
+    Dim LLen As Long, KeyLen As Long
+
+    KeyInts(0) = 1
+    KeyInts(1) = 2
+    KeyInts(2) = 3
+    KeyInts(3) = 4
+    KeyInts(4) = 5
+    KeyInts(5) = 6
+    KeyInts(6) = 7
+    KeyInts(7) = 8
+    KeyInts(8) = 9
+    KeyInts(9) = 10
+
+    KeyLen = 10 'Since our Key is always 10 bytes long
+    LLen = Len(Llave) 'Length of our Key
+    Up = 1
+    Lk = 0
+    For i = 0 To buffer.Length - 1 'For byte position...
+      buffer(CInt(i)) = CByte(buffer(CInt(i)) Xor KeyInts(CInt(Lk)) + Asc(Mid(Llave, CInt(Up), 1))) 'get a byte from the file and .XOR. it with a Key derived value
+      If Up < LLen Then
+        Up = Up + 1
+      End If
+      If Lk < KeyLen - 1 Then
+        Lk = Lk + 1
+      End If
+    Next i
+
+    Encripta = True
+
+  End Function
+
+  Public Function Desencripta(ByRef buffer() As Byte, ByVal llave As String) As Byte()
+    Dim des As TripleDESCryptoServiceProvider
+    des = New TripleDESCryptoServiceProvider()
+    des.Key = Me.TruncateHash(llave, (des.KeySize \ 8))
+    des.IV = Me.TruncateHash("", (des.BlockSize \ 8))
+
+    Dim inStream As MemoryStream = New MemoryStream()
+    Dim outStream As CryptoStream = New CryptoStream(inStream, des.CreateDecryptor(), CryptoStreamMode.Write)
+
+    outStream.Write(buffer, 0, buffer.Length)
+    outStream.FlushFinalBlock()
+    Return inStream.ToArray()
+
+  End Function
+  Public Sub TransferirFTP()
+    Try
+      Dim ftptarget1 As Uri = New Uri(_FTPServidor & _NombreBD2 & ".bak.gz")
+      My.Computer.Network.UploadFile(_NombreBD2 & ".bak.gz", ftptarget1, _FTPUsuario, _FTPPass)
+      ftptarget1 = Nothing
+			EscribeLog(Me.FHLog & " Transferencia FTP: " & _NombreBD2 & ".bak.gz")
+		Catch ex As Exception
+			EscribeLog(Me.FHLog & " Error en transferencia FTP: " & ex.Message)
+		End Try
+	End Sub
+  Public Sub EscribeLog(ByVal mensaje As String)
+    Try
+      My.Computer.FileSystem.WriteAllText(Me.CARPETADESTINO & "SQLBk.log", mensaje & vbNewLine, True)
+    Catch ex As Exception
+
+    End Try
+  End Sub
+
+#End Region
+  Private Function FHLog() As String
+      Dim _ret As String
+      _ret = Format(DateAndTime.Now, "d/MMM/yyyy hh:mm:ss tt")
+      Return _ret
+
+    End Function
+
+End Class
