@@ -150,7 +150,7 @@ Public Class FmaRespaldar
     Private Sub txtPass_Validating(ByVal sender As Object, ByVal e As System.ComponentModel.CancelEventArgs) Handles txtPass.Validating
         'Establece la conexion con la BD
         Dim ConexionBD As String
-        If cboSeguridad.Text = "W" Then
+        If cboSeguridad.Text = "Windows" Then
             ' No database is named, so the test covers only the server and the login.
             ConexionBD = "Server=" & txtServidor.Text & ";Integrated Security=true;Connection Timeout=30;Connection LifeTime=10"
         Else

@@ -34,9 +34,10 @@ Public Class clsLicencia
     End Set
   End Property
   Public Function EsValida() As Boolean
+    Dim NoSerieLeido As String = _NoSerie
     Call GeneraNoSerie()
     If _Nombre = "" Then Return False
-    Return _NoSerie = NoSerie
+    Return _NoSerie = NoSerieLeido
   End Function
   Public Function EsValida(ByVal NoSerie As String) As Boolean
     Call GeneraNoSerie()

@@ -189,7 +189,7 @@ Public Class clsSQLBk
   Public Sub TransferirFTP()
     Try
       Dim ftptarget1 As Uri = New Uri(_FTPServidor & _NombreBD2 & ".bak.gz")
-      My.Computer.Network.UploadFile(_NombreBD2 & ".bak.gz", ftptarget1, _FTPUsuario, _FTPPass)
+      My.Computer.Network.UploadFile(CARPETADESTINO & _NombreBD2 & ".bak.gz", ftptarget1, _FTPUsuario, _FTPPass)
       ftptarget1 = Nothing
 			EscribeLog(Me.FHLog & " Transferencia FTP: " & _NombreBD2 & ".bak.gz")
 		Catch ex As Exception
