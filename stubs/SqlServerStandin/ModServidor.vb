@@ -46,7 +46,7 @@ Module ModServidor
                             EnviaMensaje(Red, Concatena(TokenError(50000, 16, "The SQL Server stand-in runs only BACKUP DATABASE @NombreBD TO DISK=@Archivo sent with parameters."), TokenDone(2)))
                     End Select
                 Loop
-            Catch ex As IOException
+            Catch ex As Exception
             End Try
         End Using
     End Sub
