@@ -1,4 +1,3 @@
-
 Namespace My.Resources
 
     <Global.System.Runtime.CompilerServices.CompilerGeneratedAttribute(), _

@@ -109,14 +109,10 @@ Module ModServidor
             Respuesta = Concatena(TokenError(18456, 14, "Login failed for user '" & Nombre & "'."), TokenDone(2))
             Return False
         End If
-        Dim Programa As String = "Microsoft SQL Server"
-        Dim Ack As New MemoryStream()
-        Ack.Write(New Byte() {1, &H74, 0, 0, 4, CByte(Programa.Length)}, 0, 6)
-        Ack.Write(Encoding.Unicode.GetBytes(Programa), 0, Programa.Length * 2)
-        Ack.Write(New Byte() {15, 0, 7, &HD0}, 0, 4)
         Respuesta = Concatena(Token(&HE3, Concatena(New Byte() {4}, BVarChar("4096"), BVarChar("4096"))),
                               Token(&HE3, New Byte() {7, 5, 9, 4, &HD0, 0, &H34, 0}),
-                              Token(&HAD, Ack.ToArray()), TokenDone(0))
+                              Token(&HAD, Concatena(New Byte() {1, &H74, 0, 0, 4}, BVarChar("Microsoft SQL Server"), New Byte() {15, 0, 7, &HD0})),
+                              TokenDone(0))
         Return True
     End Function
 
