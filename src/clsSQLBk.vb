@@ -92,10 +92,11 @@ Public Class clsSQLBk
     Dim turbo As Byte() = New Byte(CInt(TAMBUFFER)) {}
     Dim numero As Long
     Dim fInfo As FileInfo
+    Dim bakF As FileStream = Nothing, bakGZF As FileStream = Nothing
     Try
 
-      Dim bakF As FileStream = File.OpenRead(CARPETADESTINO & _NombreBD2 & ".bak")
-      Dim bakGZF As FileStream = File.Create(CARPETADESTINO & _NombreBD2 & ".bak.gz")
+      bakF = File.OpenRead(CARPETADESTINO & _NombreBD2 & ".bak")
+      bakGZF = File.Create(CARPETADESTINO & _NombreBD2 & ".bak.gz")
       '1.- Crear stream de archivos
       Dim gzStream As GZipStream = New GZipStream(bakGZF, CompressionMode.Compress, True)
       Try
@@ -124,6 +125,9 @@ Public Class clsSQLBk
 
     Catch ex As Exception
 			EscribeLog(Me.FHLog & " Error al comprimir: " & ex.Message)
+		Finally
+			If bakF IsNot Nothing Then bakF.Close()
+			If bakGZF IsNot Nothing Then bakGZF.Close()
 		End Try
 
   End Sub
@@ -138,35 +142,17 @@ Public Class clsSQLBk
   End Function
 
   Public Function Encripta(ByRef buffer() As Byte, ByVal Llave As String) As Boolean
-    Dim i As Long
-    Dim KeyInts(0 To 9) As Byte
-    Dim Up As Long, Lk As Long
-    Dim LLen As Long, KeyLen As Long
+    Dim des As TripleDESCryptoServiceProvider
+    des = New TripleDESCryptoServiceProvider()
+    des.Key = Me.TruncateHash(Llave, (des.KeySize \ 8))
+    des.IV = Me.TruncateHash("", (des.BlockSize \ 8))
 
-    KeyInts(0) = 1
-    KeyInts(1) = 2
-    KeyInts(2) = 3
-    KeyInts(3) = 4
-    KeyInts(4) = 5
-    KeyInts(5) = 6
-    KeyInts(6) = 7
-    KeyInts(7) = 8
-    KeyInts(8) = 9
-    KeyInts(9) = 10
+    Dim outStream As MemoryStream = New MemoryStream()
+    Dim encStream As CryptoStream = New CryptoStream(outStream, des.CreateEncryptor(), CryptoStreamMode.Write)
 
-    KeyLen = 10 'Since our Key is always 10 bytes long
-    LLen = Len(Llave) 'Length of our Key
-    Up = 1
-    Lk = 0
-    For i = 0 To buffer.Length - 1 'For byte position...
-      buffer(CInt(i)) = CByte(buffer(CInt(i)) Xor KeyInts(CInt(Lk)) + Asc(Mid(Llave, CInt(Up), 1))) 'get a byte from the file and .XOR. it with a Key derived value
-      If Up < LLen Then
-        Up = Up + 1
-      End If
-      If Lk < KeyLen - 1 Then
-        Lk = Lk + 1
-      End If
-    Next i
+    encStream.Write(buffer, 0, buffer.Length)
+    encStream.FlushFinalBlock()
+    buffer = outStream.ToArray()
 
     Encripta = True
 
