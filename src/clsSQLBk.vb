@@ -55,8 +55,8 @@ Public Class clsSQLBk
 	Public Sub RespaldaBD()
 
     Dim Connstring As String
-    Dim Inicio As DateTime
-    Dim Fin As DateTime = Now
+    Dim Inicio As DateTime = Now
+    Dim Fin As DateTime
     If _TipoSeguridad = "W" Then
       Connstring = "Server=" & _Servidor & ";Integrated Security=true;Connection Timeout=0;Connection LifeTime=10"
     Else
@@ -76,8 +76,8 @@ Public Class clsSQLBk
       cmd = Nothing
 
       Dim bakF As FileStream = File.OpenRead(CARPETADESTINO & _NombreBD2 & ".bak")
-      Inicio = Now
-      Call EscribeLog(Me.FHLog & " Respaldo OK: " & CARPETADESTINO & _NombreBD2 & ".bak  ( " & CStr(bakF.Length \ 1024L \ 1024L) & " Mb. en " & CStr(DateDiff(DateInterval.Second, Fin, Inicio) \ 60L) & " mins. " & CStr(DateDiff(DateInterval.Second, Fin, Inicio) - (DateDiff(DateInterval.Second, Fin, Inicio) \ 60L) * 60L) & " segs. )")
+      Fin = Now
+      Call EscribeLog(Me.FHLog & " Respaldo OK: " & CARPETADESTINO & _NombreBD2 & ".bak  ( " & CStr(bakF.Length \ 1024L \ 1024L) & " Mb. en " & CStr(DateDiff(DateInterval.Second, Inicio, Fin) \ 60L) & " mins. " & CStr(DateDiff(DateInterval.Second, Inicio, Fin) - (DateDiff(DateInterval.Second, Inicio, Fin) \ 60L) * 60L) & " segs. )")
       bakF.Close()
       bakF = Nothing
     Catch ex As Exception
