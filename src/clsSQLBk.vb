@@ -164,12 +164,12 @@ Public Class clsSQLBk
     des.Key = Me.TruncateHash(llave, (des.KeySize \ 8))
     des.IV = Me.TruncateHash("", (des.BlockSize \ 8))
 
-    Dim inStream As MemoryStream = New MemoryStream()
-    Dim outStream As CryptoStream = New CryptoStream(inStream, des.CreateDecryptor(), CryptoStreamMode.Write)
+    Dim outStream As MemoryStream = New MemoryStream()
+    Dim decStream As CryptoStream = New CryptoStream(outStream, des.CreateDecryptor(), CryptoStreamMode.Write)
 
-    outStream.Write(buffer, 0, buffer.Length)
-    outStream.FlushFinalBlock()
-    Return inStream.ToArray()
+    decStream.Write(buffer, 0, buffer.Length)
+    decStream.FlushFinalBlock()
+    Return outStream.ToArray()
 
   End Function
   Public Sub TransferirFTP()
