@@ -22,7 +22,7 @@ Public Class clsSQLBk
   Private _FTPPass As String
   '------------------------------------------------------
   'Comprimir archivo
-  Private Const TAMBUFFER As Long = 4096 * 1024 'EL NUMERO MULTIPLICADO POR KB MB GB etc
+  Private Const TAMBUFFER As Integer = 4096 * 1024 'EL NUMERO MULTIPLICADO POR KB MB GB etc
   '------------------------------------------------------
   'Para el log
     Private CARPETADESTINO As String
@@ -89,27 +89,27 @@ Public Class clsSQLBk
   End Sub
 
   Public Sub ComprimeBD()
-    Dim turbo As Byte() = New Byte(CInt(TAMBUFFER)) {}
-    Dim numero As Long
+    Dim buffer As Byte() = New Byte(TAMBUFFER) {}
+    Dim leidos As Integer
     Dim fInfo As FileInfo
     Dim bakF As FileStream = Nothing, bakGZF As FileStream = Nothing
     Try
 
       bakF = File.OpenRead(CARPETADESTINO & _NombreBD2 & ".bak")
       bakGZF = File.Create(CARPETADESTINO & _NombreBD2 & ".bak.gz")
-      '1.- Crear stream de archivos
+      'Crear stream de archivos
       Dim gzStream As GZipStream = New GZipStream(bakGZF, CompressionMode.Compress, True)
       Try
-        numero = 0L
+        leidos = 0
         Do
-          numero = bakF.Read(turbo, 0, CInt(TAMBUFFER))
-          If numero > 0L Then
-            '4.- Escribir stream de archivos
-            gzStream.Write(turbo, 0, CInt(numero))
+          leidos = bakF.Read(buffer, 0, TAMBUFFER)
+          If leidos > 0 Then
+            'Escribir stream de archivos
+            gzStream.Write(buffer, 0, leidos)
           End If
 
-        Loop While numero > 0L
-        '5.- Cerrar stream de archivos
+        Loop While leidos > 0
+        'Cerrar stream de archivos
         gzStream.Close()
       Finally
         If gzStream IsNot Nothing Then gzStream.Dispose()
