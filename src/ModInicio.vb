@@ -10,7 +10,7 @@ Module ModInicio
         Dim Procesado As Boolean = False, Prm As String, F As FmaRespaldar
         Dim Rg As clsLicencia, E As Exception
         Dim Sr As clsSQLBk, Servidor As String, NombreBD As String, FTPServidor As String, FTPUsuario As String, FTPPass As String
-        Dim Password As String, Usuario As String, Seguridad As String, Unidad As String
+        Dim Password As String, Usuario As String, Seguridad As String
 
         LicenciaValida = False
 

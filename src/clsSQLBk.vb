@@ -174,9 +174,7 @@ Public Class clsSQLBk
   End Function
   Public Sub TransferirFTP()
     Try
-      Dim ftptarget1 As Uri = New Uri(_FTPServidor & _NombreBD2 & ".bak.gz")
-      My.Computer.Network.UploadFile(CARPETADESTINO & _NombreBD2 & ".bak.gz", ftptarget1, _FTPUsuario, _FTPPass)
-      ftptarget1 = Nothing
+      My.Computer.Network.UploadFile(CARPETADESTINO & _NombreBD2 & ".bak.gz", New Uri(_FTPServidor & _NombreBD2 & ".bak.gz"), _FTPUsuario, _FTPPass)
 			EscribeLog(Me.FHLog & " Transferencia FTP: " & _NombreBD2 & ".bak.gz")
 		Catch ex As Exception
 			EscribeLog(Me.FHLog & " Error en transferencia FTP: " & ex.Message)
@@ -192,9 +190,7 @@ Public Class clsSQLBk
 
 #End Region
   Private Function FHLog() As String
-      Dim _ret As String
-      _ret = Format(DateAndTime.Now, "d/MMM/yyyy hh:mm:ss tt")
-      Return _ret
+      Return Format(DateAndTime.Now, "d/MMM/yyyy hh:mm:ss tt")
 
     End Function
 
