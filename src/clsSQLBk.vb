@@ -15,7 +15,7 @@ Public Class clsSQLBk
   Private _Usuario As String
   Private _Password As String
   Private _NombreBD As String
-  Private _NombreBD2 As String
+  Private _NombreRespaldo As String
 
 	Private _FTPServidor As String
   Private _FTPUsuario As String
@@ -35,7 +35,7 @@ Public Class clsSQLBk
     _Usuario = Usuario
 		_Password = Pass
 		_NombreBD = NombreBD
-		_NombreBD2 = NombreBD & Format(Now, " yyyyMMdd HHmm")
+		_NombreRespaldo = NombreBD & Format(Now, " yyyyMMdd HHmm")
 		_TipoSeguridad = TipoSeguridad
     _FTPServidor = FTPServidor
 		_FTPUsuario = FTPUsuario
@@ -44,9 +44,9 @@ Public Class clsSQLBk
 	End Sub
 #End Region
 #Region "Propiedades"
-	Public ReadOnly Property NombreBD() As String
+	Public ReadOnly Property ArchivoRespaldo() As String
 		Get
-			Return CARPETADESTINO & _NombreBD2 & ".bak"
+			Return CARPETADESTINO & _NombreRespaldo & ".bak"
 		End Get
 	End Property
 #End Region
@@ -69,15 +69,15 @@ Public Class clsSQLBk
       CARPETADESTINO = Application.StartupPath & "\"
       Dim cmd As SqlCommand = New SqlCommand("BACKUP DATABASE @NombreBD TO DISK=@Archivo", Connection)
       cmd.Parameters.AddWithValue("@NombreBD", _NombreBD)
-      cmd.Parameters.AddWithValue("@Archivo", CARPETADESTINO & _NombreBD2 & ".bak")
+      cmd.Parameters.AddWithValue("@Archivo", CARPETADESTINO & _NombreRespaldo & ".bak")
       cmd.CommandTimeout = 0
       cmd.ExecuteNonQuery()
       Connection.Close()
       cmd = Nothing
 
-      Dim bakF As FileStream = File.OpenRead(CARPETADESTINO & _NombreBD2 & ".bak")
+      Dim bakF As FileStream = File.OpenRead(CARPETADESTINO & _NombreRespaldo & ".bak")
       Fin = Now
-      Call EscribeLog(Me.FHLog & " Respaldo OK: " & CARPETADESTINO & _NombreBD2 & ".bak  ( " & CStr(bakF.Length \ 1024L \ 1024L) & " Mb. en " & CStr(DateDiff(DateInterval.Second, Inicio, Fin) \ 60L) & " mins. " & CStr(DateDiff(DateInterval.Second, Inicio, Fin) - (DateDiff(DateInterval.Second, Inicio, Fin) \ 60L) * 60L) & " segs. )")
+      Call EscribeLog(Me.FHLog & " Respaldo OK: " & CARPETADESTINO & _NombreRespaldo & ".bak  ( " & CStr(bakF.Length \ 1024L \ 1024L) & " Mb. en " & CStr(DateDiff(DateInterval.Second, Inicio, Fin) \ 60L) & " mins. " & CStr(DateDiff(DateInterval.Second, Inicio, Fin) - (DateDiff(DateInterval.Second, Inicio, Fin) \ 60L) * 60L) & " segs. )")
       bakF.Close()
       bakF = Nothing
     Catch ex As Exception
@@ -95,8 +95,8 @@ Public Class clsSQLBk
     Dim bakF As FileStream = Nothing, bakGZF As FileStream = Nothing
     Try
 
-      bakF = File.OpenRead(CARPETADESTINO & _NombreBD2 & ".bak")
-      bakGZF = File.Create(CARPETADESTINO & _NombreBD2 & ".bak.gz")
+      bakF = File.OpenRead(CARPETADESTINO & _NombreRespaldo & ".bak")
+      bakGZF = File.Create(CARPETADESTINO & _NombreRespaldo & ".bak.gz")
       'Crear stream de archivos
       Dim gzStream As GZipStream = New GZipStream(bakGZF, CompressionMode.Compress, True)
       Try
@@ -114,11 +114,11 @@ Public Class clsSQLBk
       Finally
         If gzStream IsNot Nothing Then gzStream.Dispose()
       End Try
-			Call EscribeLog(Me.FHLog & " Compresion OK: " & CARPETADESTINO & _NombreBD2 & ".bak.gz ( " & Format((1 - (bakGZF.Length / bakF.Length)), "00%") & " " & CStr(bakF.Length \ 1024L \ 1024L) & " Mb >> " & CStr((bakGZF.Length) \ 1024L \ 1024L) & " Mb )")
+			Call EscribeLog(Me.FHLog & " Compresion OK: " & CARPETADESTINO & _NombreRespaldo & ".bak.gz ( " & Format((1 - (bakGZF.Length / bakF.Length)), "00%") & " " & CStr(bakF.Length \ 1024L \ 1024L) & " Mb >> " & CStr((bakGZF.Length) \ 1024L \ 1024L) & " Mb )")
 
       bakF.Close()
 			bakGZF.Close()
-      fInfo = New FileInfo(Me.NombreBD)
+      fInfo = New FileInfo(Me.ArchivoRespaldo)
 
       If fInfo.Exists Then fInfo.Delete()
       fInfo = Nothing
@@ -174,8 +174,8 @@ Public Class clsSQLBk
   End Function
   Public Sub TransferirFTP()
     Try
-      My.Computer.Network.UploadFile(CARPETADESTINO & _NombreBD2 & ".bak.gz", New Uri(_FTPServidor & _NombreBD2 & ".bak.gz"), _FTPUsuario, _FTPPass)
-			EscribeLog(Me.FHLog & " Transferencia FTP: " & _NombreBD2 & ".bak.gz")
+      My.Computer.Network.UploadFile(CARPETADESTINO & _NombreRespaldo & ".bak.gz", New Uri(_FTPServidor & _NombreRespaldo & ".bak.gz"), _FTPUsuario, _FTPPass)
+			EscribeLog(Me.FHLog & " Transferencia FTP: " & _NombreRespaldo & ".bak.gz")
 		Catch ex As Exception
 			EscribeLog(Me.FHLog & " Error en transferencia FTP: " & ex.Message)
 		End Try
