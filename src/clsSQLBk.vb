@@ -69,13 +69,13 @@ Public Class clsSQLBk
       CARPETADESTINO = Application.StartupPath & "\"
       Dim cmd As SqlCommand = New SqlCommand("BACKUP DATABASE @NombreBD TO DISK=@Archivo", Connection)
       cmd.Parameters.AddWithValue("@NombreBD", _NombreBD)
-      cmd.Parameters.AddWithValue("@Archivo", CARPETADESTINO & _NombreRespaldo & ".bak")
+      cmd.Parameters.AddWithValue("@Archivo", Me.ArchivoRespaldo)
       cmd.CommandTimeout = 0
       cmd.ExecuteNonQuery()
       Connection.Close()
       cmd = Nothing
 
-      Dim bakF As FileStream = File.OpenRead(CARPETADESTINO & _NombreRespaldo & ".bak")
+      Dim bakF As FileStream = File.OpenRead(Me.ArchivoRespaldo)
       Fin = Now
       Call EscribeLog(Me.FHLog & " Respaldo OK: " & CARPETADESTINO & _NombreRespaldo & ".bak  ( " & CStr(bakF.Length \ 1024L \ 1024L) & " Mb. en " & CStr(DateDiff(DateInterval.Second, Inicio, Fin) \ 60L) & " mins. " & CStr(DateDiff(DateInterval.Second, Inicio, Fin) - (DateDiff(DateInterval.Second, Inicio, Fin) \ 60L) * 60L) & " segs. )")
       bakF.Close()
@@ -95,7 +95,7 @@ Public Class clsSQLBk
     Dim bakF As FileStream = Nothing, bakGZF As FileStream = Nothing
     Try
 
-      bakF = File.OpenRead(CARPETADESTINO & _NombreRespaldo & ".bak")
+      bakF = File.OpenRead(Me.ArchivoRespaldo)
       bakGZF = File.Create(CARPETADESTINO & _NombreRespaldo & ".bak.gz")
       'Crear stream de archivos
       Dim gzStream As GZipStream = New GZipStream(bakGZF, CompressionMode.Compress, True)
